@@ -1,0 +1,36 @@
+Imports System.CodeDom.Compiler
+Imports System.Xml.Serialization
+
+''' <summary>
+''' Unlike most lists here, 0 is a defined code (Item0). A field left unset is written as "0"
+''' and cannot be told apart from an explicit 0. Values 6 to 87 are undefined.
+''' </summary>
+<System.CodeDom.Compiler.GeneratedCodeAttribute("xsd", "2.0.50727.3038"), _
+ System.SerializableAttribute(), _
+ System.Xml.Serialization.XmlTypeAttribute(AnonymousType:=True, Namespace:="http://www.ct.gov/dot/schemas/CTCrash.xsd")> _
+Public Enum typePersonDriversLicenseDriverLicenseNumberClassAndEndorsementsClass
+
+    <System.Xml.Serialization.XmlEnumAttribute("0")> _
+    Item0 = 0
+
+    <System.Xml.Serialization.XmlEnumAttribute("1")> _
+    Item1 = 1
+
+    <System.Xml.Serialization.XmlEnumAttribute("2")> _
+    Item2 = 2
+
+    <System.Xml.Serialization.XmlEnumAttribute("3")> _
+    Item3 = 3
+
+    <System.Xml.Serialization.XmlEnumAttribute("4")> _
+    Item4 = 4
+
+    <System.Xml.Serialization.XmlEnumAttribute("5")> _
+    Item5 = 5
+
+    <System.Xml.Serialization.XmlEnumAttribute("88")> _
+    NotApplicable = 88
+
+    <System.Xml.Serialization.XmlEnumAttribute("99")> _
+    Unknown = 99
+End Enum
