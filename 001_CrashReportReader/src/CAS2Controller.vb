@@ -1288,13 +1288,13 @@ Public NotInheritable Class CAS2Controller
                 ' replace it with the letters N, S, E and W. Any other member is sent as its
                 ' number in text form to the Char parameter.
                 oDirectionOfTravel = CStr(CInt(vehicle.DirectionOfTravelBeforeCrash.LogDirection.Value))
-                If (vehicle.DirectionOfTravelBeforeCrash.LogDirection.Value = typeVehicleDirectionOfTravelBeforeCrashLogDirection.Item0) Then
+                If (vehicle.DirectionOfTravelBeforeCrash.LogDirection.Value = typeVehicleDirectionOfTravelBeforeCrashLogDirection.N) Then
                     oDirectionOfTravel = "N"
-                ElseIf (vehicle.DirectionOfTravelBeforeCrash.LogDirection.Value = typeVehicleDirectionOfTravelBeforeCrashLogDirection.Item1) Then
+                ElseIf (vehicle.DirectionOfTravelBeforeCrash.LogDirection.Value = typeVehicleDirectionOfTravelBeforeCrashLogDirection.S) Then
                     oDirectionOfTravel = "S"
-                ElseIf (vehicle.DirectionOfTravelBeforeCrash.LogDirection.Value = typeVehicleDirectionOfTravelBeforeCrashLogDirection.Item2) Then
+                ElseIf (vehicle.DirectionOfTravelBeforeCrash.LogDirection.Value = typeVehicleDirectionOfTravelBeforeCrashLogDirection.E) Then
                     oDirectionOfTravel = "E"
-                ElseIf (vehicle.DirectionOfTravelBeforeCrash.LogDirection.Value = typeVehicleDirectionOfTravelBeforeCrashLogDirection.Item3) Then
+                ElseIf (vehicle.DirectionOfTravelBeforeCrash.LogDirection.Value = typeVehicleDirectionOfTravelBeforeCrashLogDirection.W) Then
                     oDirectionOfTravel = "W"
                 End If
             End If
@@ -2552,7 +2552,7 @@ Public NotInheritable Class CAS2Controller
                 retVal = 3
             ElseIf witnessStatementSource = typeWitnessWitnessStatementSource.Item4 Then
                 retVal = 4
-            ElseIf witnessStatementSource = typeWitnessWitnessStatementSource.Item5 Then
+            ElseIf witnessStatementSource = typeWitnessWitnessStatementSource.Item88 Then
                 retVal = 88
             End If
         End If
@@ -2576,7 +2576,7 @@ Public NotInheritable Class CAS2Controller
                 retVal = 4
             ElseIf witnessObservationVerification = typeWitnessWitnessObservationVerification.Item5 Then
                 retVal = 5
-            ElseIf witnessObservationVerification = typeWitnessWitnessObservationVerification.Item6 Then
+            ElseIf witnessObservationVerification = typeWitnessWitnessObservationVerification.Item88 Then
                 retVal = 88
             End If
         End If
@@ -2600,7 +2600,7 @@ Public NotInheritable Class CAS2Controller
                 retVal = 4
             ElseIf witnessStatementType = typeWitnessWitnessStatementType.Item5 Then
                 retVal = 5
-            ElseIf witnessStatementType = typeWitnessWitnessStatementType.Item6 Then
+            ElseIf witnessStatementType = typeWitnessWitnessStatementType.Item88 Then
                 retVal = 88
             End If
         End If

@@ -16,13 +16,6 @@ Imports System.Text
 Public Class ImportBO
   Implements IDisposable
 
-  Public Enum LoggingDetailLevels
-    None = 0
-    PrioritiesOnly = 1
-    PrioritiesAndWarnings = 2
-    PrioritiesWarningAndInformationalMessages = 3
-  End Enum
-
   Public Enum StagesOfProcessing
 
     Idle = 0

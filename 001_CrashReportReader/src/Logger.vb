@@ -9,6 +9,13 @@ Imports System.Diagnostics
 ''' </summary>
 Public Class Logger
 
+    Public Enum LoggingDetailLevels
+        None = 0
+        PrioritiesOnly = 1
+        PrioritiesAndWarnings = 2
+        PrioritiesWarningAndInformationalMessages = 3
+    End Enum
+
     '''-----------------------------------------------------------------------
     ''' READ-ONLY: LogFileSpec
     '''-----------------------------------------------------------------------

@@ -412,8 +412,7 @@ Partial Public Class EditRulesValidator
    End Function
 
    ''' <summary>
-   ''' Rule 059 flags Dawn in April through October and uses the same 5:45 AM to 8:00 AM window as
-   ''' rule 058.
+   ''' Rule 059 flags Dawn in April through October outside 4:45 AM to 8:00 AM.
    ''' </summary>
    Private Function ApplyValidationRule059(ByRef c As CrashesCrash, ByRef r As ValidationRule) As EditRuleValidationResults
       Dim condition1 As Boolean = False
@@ -428,7 +427,7 @@ Partial Public Class EditRulesValidator
                         c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.Dawn)
          If condition1 Then
             condition2 = False
-            condition2 = ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #5:45:00 AM#) Or
+            condition2 = ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #4:45:00 AM#) Or
                            (c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #8:00:00 AM#))
             If condition2 Then
                If r.RuleType = ValidationRule.RuleTypes.Acceptance Then

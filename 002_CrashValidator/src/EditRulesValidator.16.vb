@@ -404,8 +404,8 @@ Partial Class EditRulesValidator
 
     End Function
     ''' <summary>
-    ''' Rule 108 applies the same restraint test as rule 107. Its messages carry this rule's own ID
-    ''' and summary.
+    ''' Rule 108 applies rule 107's test to HelmetUse. Its messages carry this rule's own ID and
+    ''' summary.
     ''' </summary>
     Private Function ApplyValidationRule108(ByRef c As CrashesCrash, ByRef r As ValidationRule) As EditRuleValidationResults
 
@@ -423,7 +423,7 @@ Partial Class EditRulesValidator
                     m.MotoristPersonalInformation.PersonType = typePersonPersonType.Passenger) AndAlso
                     Not IsBusPassenger(c, m) AndAlso
                     (m.RestraintSystems Is Nothing OrElse
-                    m.RestraintSystems.RestraintSystem Is Nothing)) Then
+                    m.RestraintSystems.HelmetUse Is Nothing)) Then
 
                     Dim driverPassengerText As String = "Person ID " & m.MotoristPersonalInformation.PersonID
                     If (r.RuleType = ValidationRule.RuleTypes.Acceptance) Then

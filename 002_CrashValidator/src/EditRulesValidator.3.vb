@@ -536,11 +536,11 @@ Partial Public Class EditRulesValidator
                 condition = CInt(c.CaseSummary.CrashSummary.RelationToJunction.CrashSpecificLocation.Value)
             End If
 
-            ' Only codes 1, 4 and 6 through 14 trigger the intersection check; 2, 3, 5 and any
-            ' other value pass.
+            ' Only codes 1 and 4 through 14 trigger the intersection check; 2, 3 and any other
+            ' value pass.
             ruleFail = (condition = 1) Or _
                 (condition = 4) Or _
-                (condition = 4) Or _
+                (condition = 5) Or _
                 (condition = 6) Or _
                 (condition = 7) Or _
                 (condition = 8) Or _

@@ -24,7 +24,7 @@ Partial Public Class EditRulesValidator
                     ' The If operator evaluates the status compare only when the person, the
                     ' alcohol test and its status are all present. If any of them is missing, the
                     ' person is skipped.
-                    If (If((m Is Nothing OrElse m.MotoristPersonalInformation.AlcoholTest Is Nothing OrElse m.MotoristPersonalInformation.AlcoholTest.TestStatus Is Nothing), False, m.MotoristPersonalInformation.AlcoholTest.TestStatus = typePersonAlcoholTestTestStatus.NotDetermined OrElse m.MotoristPersonalInformation.AlcoholTest.TestStatus = typePersonAlcoholTestTestStatus.NotReported)) Then
+                    If (If((m Is Nothing OrElse m.MotoristPersonalInformation.AlcoholTest Is Nothing OrElse m.MotoristPersonalInformation.AlcoholTest.TestStatus Is Nothing), False, m.MotoristPersonalInformation.AlcoholTest.TestStatus = typePersonAlcoholTestTestStatus.TestGiven OrElse m.MotoristPersonalInformation.AlcoholTest.TestStatus = typePersonAlcoholTestTestStatus.TestRefused)) Then
                         ' A missing TypeOfTest is treated as 88, so an absent test type fails the
                         ' same way as an explicit 88.
                         BlnErrTemp2 = IIf(m.MotoristPersonalInformation.AlcoholTest.TypeOfTest IsNot Nothing, m.MotoristPersonalInformation.AlcoholTest.TypeOfTest, 88) = 88
@@ -47,7 +47,7 @@ Partial Public Class EditRulesValidator
                 ' When Nonmotorist is Nothing, only motorists are checked.
                 If c.Nonmotorist IsNot Nothing Then
                     For Each nm As typeNonmotorist In c.Nonmotorist
-                        If (If((nm Is Nothing OrElse nm.NonmotoristPersonalInformation.AlcoholTest Is Nothing OrElse nm.NonmotoristPersonalInformation.AlcoholTest.TestStatus Is Nothing), False, nm.NonmotoristPersonalInformation.AlcoholTest.TestStatus = typePersonAlcoholTestTestStatus.NotDetermined OrElse nm.NonmotoristPersonalInformation.AlcoholTest.TestStatus = typePersonAlcoholTestTestStatus.NotReported)) Then
+                        If (If((nm Is Nothing OrElse nm.NonmotoristPersonalInformation.AlcoholTest Is Nothing OrElse nm.NonmotoristPersonalInformation.AlcoholTest.TestStatus Is Nothing), False, nm.NonmotoristPersonalInformation.AlcoholTest.TestStatus = typePersonAlcoholTestTestStatus.TestGiven OrElse nm.NonmotoristPersonalInformation.AlcoholTest.TestStatus = typePersonAlcoholTestTestStatus.TestRefused)) Then
                             BlnErrTemp2 = IIf(nm.NonmotoristPersonalInformation.AlcoholTest.TypeOfTest IsNot Nothing, nm.NonmotoristPersonalInformation.AlcoholTest.TypeOfTest, 88) = 88
                             If (BlnErrTemp2) Then
                                 ErrLocation = "PersonID " & nm.NonmotoristPersonalInformation.PersonID
@@ -98,7 +98,7 @@ Partial Public Class EditRulesValidator
                         ' A missing status becomes -1, which matches neither accepted value, so a
                         ' test type with no status fails.
                         intTestResult = IIf(m.MotoristPersonalInformation.AlcoholTest.TestStatus IsNot Nothing, m.MotoristPersonalInformation.AlcoholTest.TestStatus, -1)
-                        BlnErrTemp2 = intTestResult <> typePersonAlcoholTestTestStatus.NotDetermined AndAlso intTestResult <> typePersonAlcoholTestTestStatus.NotReported
+                        BlnErrTemp2 = intTestResult <> typePersonAlcoholTestTestStatus.TestGiven AndAlso intTestResult <> typePersonAlcoholTestTestStatus.TestRefused
                         If (BlnErrTemp2) Then
                             ErrLocation = "PersonID " & m.MotoristPersonalInformation.PersonID
                             If (r.RuleType = ValidationRule.RuleTypes.[Acceptance]) Then
@@ -116,7 +116,7 @@ Partial Public Class EditRulesValidator
                     For Each nm As typeNonmotorist In c.Nonmotorist
                         If (If((nm Is Nothing OrElse nm.NonmotoristPersonalInformation.AlcoholTest Is Nothing OrElse nm.NonmotoristPersonalInformation.AlcoholTest.TypeOfTest Is Nothing), False, nm.NonmotoristPersonalInformation.AlcoholTest.TypeOfTest <> 88)) Then
                             intTestResult = IIf(nm.NonmotoristPersonalInformation.AlcoholTest.TestStatus IsNot Nothing, nm.NonmotoristPersonalInformation.AlcoholTest.TestStatus, -1)
-                            BlnErrTemp2 = intTestResult <> typePersonAlcoholTestTestStatus.NotDetermined AndAlso intTestResult <> typePersonAlcoholTestTestStatus.NotReported
+                            BlnErrTemp2 = intTestResult <> typePersonAlcoholTestTestStatus.TestGiven AndAlso intTestResult <> typePersonAlcoholTestTestStatus.TestRefused
                             If (BlnErrTemp2) Then
                                 ErrLocation = "PersonID " & nm.NonmotoristPersonalInformation.PersonID
                                 If (r.RuleType = ValidationRule.RuleTypes.[Acceptance]) Then
@@ -157,7 +157,7 @@ Partial Public Class EditRulesValidator
             Try
                 Dim motorists As typeMotorist() = GetMotorists(c)
                 For Each m As typeMotorist In motorists
-                    If (If((m Is Nothing OrElse m.MotoristPersonalInformation.DrugTest Is Nothing OrElse m.MotoristPersonalInformation.DrugTest.TestStatus Is Nothing), False, m.MotoristPersonalInformation.DrugTest.TestStatus = typePersonDrugTestTestStatus.NotDetermined)) Then
+                    If (If((m Is Nothing OrElse m.MotoristPersonalInformation.DrugTest Is Nothing OrElse m.MotoristPersonalInformation.DrugTest.TestStatus Is Nothing), False, m.MotoristPersonalInformation.DrugTest.TestStatus = typePersonDrugTestTestStatus.TestGiven)) Then
                         ' As in rule 042, a missing drug TypeOfTest counts as 88.
                         BlnErrTemp2 = IIf(m.MotoristPersonalInformation.DrugTest.TypeOfTest IsNot Nothing, m.MotoristPersonalInformation.DrugTest.TypeOfTest, 88) = 88
                         If (BlnErrTemp2) Then
@@ -175,7 +175,7 @@ Partial Public Class EditRulesValidator
 
                 If c.Nonmotorist IsNot Nothing Then
                     For Each nm As typeNonmotorist In c.Nonmotorist
-                        If (If((nm Is Nothing OrElse nm.NonmotoristPersonalInformation.DrugTest Is Nothing OrElse nm.NonmotoristPersonalInformation.DrugTest.TestStatus Is Nothing), False, nm.NonmotoristPersonalInformation.DrugTest.TestStatus = typePersonDrugTestTestStatus.NotDetermined)) Then
+                        If (If((nm Is Nothing OrElse nm.NonmotoristPersonalInformation.DrugTest Is Nothing OrElse nm.NonmotoristPersonalInformation.DrugTest.TestStatus Is Nothing), False, nm.NonmotoristPersonalInformation.DrugTest.TestStatus = typePersonDrugTestTestStatus.TestGiven)) Then
                             BlnErrTemp2 = IIf(nm.NonmotoristPersonalInformation.DrugTest.TypeOfTest IsNot Nothing, nm.NonmotoristPersonalInformation.DrugTest.TypeOfTest, 88) = 88
                             If (BlnErrTemp2) Then
                                 ErrLocation = "PersonID " & nm.NonmotoristPersonalInformation.PersonID
@@ -222,7 +222,7 @@ Partial Public Class EditRulesValidator
                         ' A missing status becomes -1 and therefore fails whenever a test type
                         ' other than 88 is given.
                         intTestResult = IIf(m.MotoristPersonalInformation.DrugTest.TestStatus IsNot Nothing, m.MotoristPersonalInformation.DrugTest.TestStatus, -1)
-                        BlnErrTemp2 = intTestResult <> typePersonDrugTestTestStatus.NotDetermined AndAlso intTestResult <> typePersonDrugTestTestStatus.NotReported
+                        BlnErrTemp2 = intTestResult <> typePersonDrugTestTestStatus.TestGiven AndAlso intTestResult <> typePersonDrugTestTestStatus.TestRefused
                         If (BlnErrTemp2) Then
                             ErrLocation = "PersonID " & m.MotoristPersonalInformation.PersonID
                             If (r.RuleType = ValidationRule.RuleTypes.[Acceptance]) Then
@@ -240,7 +240,7 @@ Partial Public Class EditRulesValidator
                     For Each nm As typeNonmotorist In c.Nonmotorist
                         If (If((nm Is Nothing OrElse nm.NonmotoristPersonalInformation.DrugTest Is Nothing OrElse nm.NonmotoristPersonalInformation.DrugTest.TypeOfTest Is Nothing), False, nm.NonmotoristPersonalInformation.DrugTest.TypeOfTest <> 88)) Then
                             intTestResult = IIf(nm.NonmotoristPersonalInformation.DrugTest.TestStatus IsNot Nothing, nm.NonmotoristPersonalInformation.DrugTest.TestStatus, -1)
-                            BlnErrTemp2 = intTestResult <> typePersonDrugTestTestStatus.NotDetermined AndAlso intTestResult <> typePersonDrugTestTestStatus.NotReported
+                            BlnErrTemp2 = intTestResult <> typePersonDrugTestTestStatus.TestGiven AndAlso intTestResult <> typePersonDrugTestTestStatus.TestRefused
                             If (BlnErrTemp2) Then
                                 ErrLocation = "PersonID " & nm.NonmotoristPersonalInformation.PersonID
                                 If (r.RuleType = ValidationRule.RuleTypes.[Acceptance]) Then

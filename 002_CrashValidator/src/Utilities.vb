@@ -113,7 +113,7 @@ Public Class Utilities
 
                         If p.InjuryStatus = typePersonInjuryStatus.A OrElse p.InjuryStatus = typePersonInjuryStatus.B OrElse p.InjuryStatus = typePersonInjuryStatus.C Then
                             If Not p.TransportedToFirstMedicalFacilityBy Is Nothing AndAlso p.TransportedToFirstMedicalFacilityBy.TransportSource.HasValue Then
-                                If p.TransportedToFirstMedicalFacilityBy.TransportSource = typePersonTransportedToFirstMedicalFacilityByTransportSource.Airmedevac OrElse p.TransportedToFirstMedicalFacilityBy.TransportSource = typePersonTransportedToFirstMedicalFacilityByTransportSource.Ground OrElse p.TransportedToFirstMedicalFacilityBy.TransportSource = typePersonTransportedToFirstMedicalFacilityByTransportSource.Lawenforcement _
+                                If p.TransportedToFirstMedicalFacilityBy.TransportSource = typePersonTransportedToFirstMedicalFacilityByTransportSource.Item2 OrElse p.TransportedToFirstMedicalFacilityBy.TransportSource = typePersonTransportedToFirstMedicalFacilityByTransportSource.Item3 OrElse p.TransportedToFirstMedicalFacilityBy.TransportSource = typePersonTransportedToFirstMedicalFacilityByTransportSource.Item4 _
                                     OrElse p.TransportedToFirstMedicalFacilityBy.TransportSource = typePersonTransportedToFirstMedicalFacilityByTransportSource.Other Then
                                     ' Despite its name, hasFatality is also set for an A, B or C
                                     ' injured person who was transported by one of these four
@@ -140,12 +140,12 @@ Public Class Utilities
                     If Not v.VehicleInformation Is Nothing Then
                         ' Any vehicle in the crash counts here, not just the commercial one. A
                         ' Towed value with no entry falls through to the damage check.
-                        If v.VehicleInformation.Towed.HasValue AndAlso v.VehicleInformation.Towed = typeVehicleTowed.Yes Then
+                        If v.VehicleInformation.Towed.HasValue AndAlso v.VehicleInformation.Towed = typeVehicleTowed.TowedDueToDisablingDamage Then
                             hasTow = True
                             Exit For
                         Else
                             If Not v.VehicleInformation.VehicleDamage Is Nothing Then
-                                If v.VehicleInformation.VehicleDamage.ExtentOfVehicleDamage.HasValue AndAlso v.VehicleInformation.VehicleDamage.ExtentOfVehicleDamage = typeVehicleVehicleDamageExtentOfVehicleDamage.Disablingdamage Then
+                                If v.VehicleInformation.VehicleDamage.ExtentOfVehicleDamage.HasValue AndAlso v.VehicleInformation.VehicleDamage.ExtentOfVehicleDamage = typeVehicleVehicleDamageExtentOfVehicleDamage.Item4 Then
                                     'disabling damage
                                     hasTow = True
                                     Exit For
