@@ -3,8 +3,10 @@
 ' encryption). Each database named by a connection string's Initial Catalog is a DataSet seeded
 ' from <name>.xml beside this program. A stored procedure named like a seeded table returns that
 ' table; any other procedure call adds a row to a table named after the procedure (its parameters
-' as columns) and returns the row's number as its return status. SELECT statements are answered
-' from the tables. After each change the database is written to <data folder>/<name>.xml.
+' as columns) and returns the row's number as its return status. A PostCrash call also adds the
+' crash to the database's Crashes table, when it has one: CrashID and DOTCaseNumber are the returned
+' number, CrashTownID, LawEnforcementAgencyID and CaseIdentifier come from the call's parameters.
+' SELECT statements are answered from the tables. After each change the database is written to <data folder>/<name>.xml.
 '
 ' Usage: mono SqlServer.exe [port, default 1433] [data folder, default ./SqlServerData]
 
@@ -100,8 +102,13 @@ Public Class Store
         End If
       Next
       table.Rows.Add(row)
+      Dim number As Integer = CInt(row(RowNumberColumn))
+      Dim crashes As DataTable = ds.Tables("Crashes")
+      If procedureName.Equals("PostCrash", StringComparison.OrdinalIgnoreCase) AndAlso crashes IsNot Nothing Then
+        crashes.Rows.Add(number, number, row("CrashTownID"), row("LawEnforcementAgencyID"), row("CaseIdentifier"))
+      End If
       Save(databaseName)
-      Return CInt(row(RowNumberColumn))
+      Return number
     End SyncLock
   End Function
 

@@ -51,6 +51,10 @@ Public Class CasPostingTests
       Assert.Equal(File.ReadAllText(fileSpec), Rows(cas2, "PostDocumentContents", "RowNumber", document.DocumentID).Single()("DocumentContent"))
       Dim crashes As DataRow() = Rows(cas2, "PostCrashReportResults", "DocumentID", document.DocumentID).SelectMany(Function(report) Rows(cas2, "PostCrash", "CrashReportID", report("RowNumber"))).ToArray()
       Assert.Equal(2, crashes.Length)
+      ' PostCase hands back each crash's DOT case number, which CAS2 makes its crash ID.
+      For Each posted As DataRow In crashes
+        Assert.Contains("DOT Case Number: " & CStr(posted("RowNumber")) & vbCrLf, results)
+      Next
       ' The sample's first crash has vehicles, drivers, a nonmotorist and a witness.
       Dim crash As DataRow = crashes(0)
       Assert.Equal("SPD01", crash("LawEnforcementAgencyID"))
