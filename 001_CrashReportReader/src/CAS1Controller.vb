@@ -378,9 +378,10 @@ Public NotInheritable Class CAS1Controller
             ' case. It is converted to plain text through a RichTextBox; any other text is stored
             ' exactly as joined.
             If Narrative.StartsWith("{\rtf1", StringComparison.OrdinalIgnoreCase) Then
-                Dim objRTB As New RichTextBox
-                objRTB.Rtf = Narrative
-                Narrative = objRTB.Text
+                Using objRTB As New RichTextBox
+                    objRTB.Rtf = Narrative
+                    Narrative = objRTB.Text
+                End Using
             End If
 
         End If
@@ -1697,15 +1698,16 @@ Public NotInheritable Class CAS1Controller
 
     'CR 102
     Private Shared Sub PostPedestrian(ByVal iDOTCaseNumber As Integer, ByVal nonmotorist As CrashValidator.typeNonmotorist)
-        ' Writes a pedestrian row, then the nonmotorist MMUCC elements. DateOfBirth must exist and
-        ' InjuryStatus must hold a value, because both are read without a null check. Names split
+        ' Writes a pedestrian row, then the nonmotorist MMUCC elements. An absent DateOfBirth or
+        ' an unset InjuryStatus goes as NULL. Names split
         ' on spaces only and are not trimmed, so "DOE, JOHN" gives first name "DOE," and last name
         ' "JOHN".
         Dim PersonID As Integer = CInt(nonmotorist.NonmotoristPersonalInformation.PersonID)
 
         Dim DOB As Nullable(Of DateTime) = Nothing
-        ' Only the inner BirthDate is checked here; DateOfBirth itself must not be Nothing.
-        If nonmotorist.NonmotoristPersonalInformation.DateOfBirth.BirthDate.HasValue Then
+        ' Both DateOfBirth and the inner BirthDate are checked here.
+        If nonmotorist.NonmotoristPersonalInformation.DateOfBirth IsNot Nothing _
+            AndAlso nonmotorist.NonmotoristPersonalInformation.DateOfBirth.BirthDate.HasValue Then
             DOB = nonmotorist.NonmotoristPersonalInformation.DateOfBirth.BirthDate.Value
         End If
 
@@ -1770,8 +1772,8 @@ Public NotInheritable Class CAS1Controller
         cmd.Parameters.Add(CAS1Controller.GetInputParameter("@DOTCaseNumber", SqlDbType.Int, iDOTCaseNumber))
         cmd.Parameters.Add(CAS1Controller.GetInputParameter("@PersonID", SqlDbType.Int, PersonID))
         ' The injury code is sent without mapping, unlike the letters PostOccupant sends.
-        ' InjuryStatus must hold a value or .Value throws.
-        cmd.Parameters.Add(CAS1Controller.GetInputParameter("@InjuryClassification", SqlDbType.Char, nonmotorist.NonmotoristPersonalInformation.InjuryStatus.Value)) 'Old injury type = New person injury type.
+        ' An unset InjuryStatus goes as NULL.
+        cmd.Parameters.Add(CAS1Controller.GetInputParameter("@InjuryClassification", SqlDbType.Char, If(nonmotorist.NonmotoristPersonalInformation.InjuryStatus Is Nothing, DBNull.Value, nonmotorist.NonmotoristPersonalInformation.InjuryStatus.Value))) 'Old injury type = New person injury type.
         cmd.Parameters.Add(CAS1Controller.GetInputParameter("@DOB", SqlDbType.DateTime, If(DOB Is Nothing, DBNull.Value, DOB)))
         ' Pedestrian maneuver and alcohol or drugs are always sent as 0.
         cmd.Parameters.Add(CAS1Controller.GetInputParameter("@PedestrianManeuver", SqlDbType.Int, 0))
@@ -1808,12 +1810,13 @@ Public NotInheritable Class CAS1Controller
 
     'CR 102
     Private Shared Sub PostOtherPersons(ByVal iDOTCaseNumber As Integer, ByVal nonmotorist As CrashValidator.typeNonmotorist)
-        ' Writes a nonmotorist who is not a pedestrian. DateOfBirth must exist. The same
-        ' space-only name split as PostPedestrian applies, and an unset InjuryStatus goes as NULL.
+        ' Writes a nonmotorist who is not a pedestrian. The same space-only name split as
+        ' PostPedestrian applies, and an absent DateOfBirth or an unset InjuryStatus goes as NULL.
         Dim PersonID As Integer = Integer.Parse(nonmotorist.NonmotoristPersonalInformation.PersonID)
 
         Dim DOB As Nullable(Of DateTime) = Nothing
-        If nonmotorist.NonmotoristPersonalInformation.DateOfBirth.BirthDate.HasValue Then
+        If nonmotorist.NonmotoristPersonalInformation.DateOfBirth IsNot Nothing _
+            AndAlso nonmotorist.NonmotoristPersonalInformation.DateOfBirth.BirthDate.HasValue Then
             DOB = nonmotorist.NonmotoristPersonalInformation.DateOfBirth.BirthDate.Value
         End If
 
@@ -1931,7 +1934,8 @@ Public NotInheritable Class CAS1Controller
         Dim PersonID As Integer = Integer.Parse(witness.WitnessPersonalInformation.PersonID)
 
         Dim DOB As Nullable(Of DateTime) = Nothing
-        If witness.WitnessPersonalInformation.DateOfBirth.BirthDate.HasValue Then
+        If witness.WitnessPersonalInformation.DateOfBirth IsNot Nothing _
+            AndAlso witness.WitnessPersonalInformation.DateOfBirth.BirthDate.HasValue Then
             DOB = witness.WitnessPersonalInformation.DateOfBirth.BirthDate.Value
         End If
 
