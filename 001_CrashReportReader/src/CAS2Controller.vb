@@ -893,9 +893,10 @@ Public NotInheritable Class CAS2Controller
             ' An RTF narrative is converted to plain text by loading it into a RichTextBox and
             ' reading back its Text.
             If narrative.StartsWith("{\rtf1", StringComparison.OrdinalIgnoreCase) Then
-                Dim rtf As New System.Windows.Forms.RichTextBox()
-                rtf.Rtf = narrative
-                narrative = rtf.Text
+                Using rtf As New System.Windows.Forms.RichTextBox()
+                    rtf.Rtf = narrative
+                    narrative = rtf.Text
+                End Using
             End If
         End If
 
