@@ -933,7 +933,7 @@ Public Class ImportBO
     Dim iVYear As Integer
     While nav.MoveToFollowing("VehicleModelYear", ns)
       If Not String.IsNullOrEmpty(nav.Value) Then
-        Int32.TryParse(nav.Value, iVYear)
+        If Not Int32.TryParse(nav.Value, iVYear) Then Continue While
         If iVYear < 50 Then
           nav.SetValue(CStr(2000 + (iVYear)))
         ElseIf iVYear < 100 Then
@@ -1352,12 +1352,14 @@ Public Class ImportBO
       Debug.Print(strMessage)
       WriteConsoleLine(strMessage)
       Logger.WriteMessageToLog(Logger.LogFileSpec, strMessage, Logger.LoggingDetailLevels.PrioritiesWarningAndInformationalMessages)
+      Try : OpenWinSCPSession.Dispose() : Catch exDispose As Exception : End Try
       OpenWinSCPSession = Nothing
     Catch ex As Exception
       Dim strMessage As String = "Exception thrown in OpenWinSCPSession: " & ex.Message.ToString
       Debug.Print(strMessage)
       WriteConsoleLine(strMessage)
       Logger.WriteMessageToLog(Logger.LogFileSpec, strMessage, Logger.LoggingDetailLevels.PrioritiesWarningAndInformationalMessages)
+      Try : OpenWinSCPSession.Dispose() : Catch exDispose As Exception : End Try
       OpenWinSCPSession = Nothing
     Finally
       sessionoptions1 = Nothing
@@ -1534,16 +1536,16 @@ Public Class ImportBO
       CrashDocument = DirectCast(ser.Deserialize(nodeReader), Crashes)
       blnReturnCode = True
     Catch ex As System.TypeLoadException
-      strMessage = "Unable to read XML file " & IO.Path.GetFileName(CrashFilespec) & " due to type load exception: " & ex.InnerException.Message
-      Logger.WriteMessageToLog("Failure to deserialize the XML file: " & vbNewLine & ex.Message & vbNewLine & ex.InnerException.Message & vbNewLine & ex.StackTrace, Logger.LoggingDetailLevels.PrioritiesWarningAndInformationalMessages)
+      strMessage = "Unable to read XML file " & IO.Path.GetFileName(CrashFilespec) & " due to type load exception: " & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, String.Empty)
+      Logger.WriteMessageToLog("Failure to deserialize the XML file: " & vbNewLine & ex.Message & vbNewLine & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, String.Empty) & vbNewLine & ex.StackTrace, Logger.LoggingDetailLevels.PrioritiesWarningAndInformationalMessages)
       Throw New System.Exception(strMessage)
     Catch ex As System.InvalidOperationException
-      strMessage = "Unable to read XML file " & IO.Path.GetFileName(CrashFilespec) & " due to an invalid operation exception: " & ex.InnerException.Message
-      Logger.WriteMessageToLog("Failure to deserialize the XML file: " & vbNewLine & ex.Message & vbNewLine & ex.InnerException.Message & vbNewLine & ex.StackTrace, Logger.LoggingDetailLevels.PrioritiesWarningAndInformationalMessages)
+      strMessage = "Unable to read XML file " & IO.Path.GetFileName(CrashFilespec) & " due to an invalid operation exception: " & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, String.Empty)
+      Logger.WriteMessageToLog("Failure to deserialize the XML file: " & vbNewLine & ex.Message & vbNewLine & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, String.Empty) & vbNewLine & ex.StackTrace, Logger.LoggingDetailLevels.PrioritiesWarningAndInformationalMessages)
       Throw New System.Exception(strMessage)
     Catch ex As Exception
       strMessage = "Unable to read XML file " & IO.Path.GetFileName(CrashFilespec) & vbNewLine & ex.StackTrace
-      Logger.WriteMessageToLog("Failure to deserialize the XML file: " & vbNewLine & ex.Message & vbNewLine & ex.InnerException.Message & vbNewLine & ex.StackTrace, Logger.LoggingDetailLevels.PrioritiesWarningAndInformationalMessages)
+      Logger.WriteMessageToLog("Failure to deserialize the XML file: " & vbNewLine & ex.Message & vbNewLine & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, String.Empty) & vbNewLine & ex.StackTrace, Logger.LoggingDetailLevels.PrioritiesWarningAndInformationalMessages)
       Throw New System.Exception(strMessage)
     Finally
       'Nothing
@@ -1623,7 +1625,7 @@ Public Class ImportBO
       SendDOTPropertyEmail( _
           "EVTELOR Property Damage Notification", _
           "DOT Case Number: " & iDOTCaseNumber.ToString & vbCrLf & _
-          "Date of Crash: " & IIf(crash.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.HasValue, crash.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.Value.ToShortDateString, "unknown") & vbCrLf & _
+          "Date of Crash: " & If(crash.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.HasValue, crash.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.Value.ToShortDateString, "unknown") & vbCrLf & _
           "Town: " & crash.CaseSummary.CrashSummary.CrashTownName.ToString & vbCrLf & _
           "Agency: " & GetLawEnforcementAgencyName(crash.CaseSummary.LawEnforcementSummary.SourceOfInformation) & vbCrLf & _
           "Case Identifier: " & crash.CaseSummary.CrashSummary.CaseIdentifier & vbCrLf & _
@@ -1690,7 +1692,8 @@ Public Class ImportBO
 
         Dim strRecipientsList As String = String.Join(",", lstEmailAddresses)
         dotmail.Send(strBody, strSubject, strRecipientsList, "")
-      Catch
+      Catch ex As Exception
+        Logger.WriteMessageToLog(Logger.LogFileSpec, "Exception thrown in SendDOTPropertyEmail: " & ex.Message, Logger.LoggingDetailLevels.PrioritiesWarningAndInformationalMessages)
       End Try
     End If
   End Sub
