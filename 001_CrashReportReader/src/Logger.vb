@@ -47,7 +47,7 @@ Public Class Logger
             ' the message without affecting the caller.
             Try
                 ' Build the full string
-                Dim sByTs As String = "[" + Date.Now.ToString("yyyy-MM-dd hh:mm:ss") + "] " + _
+                Dim sByTs As String = "[" + Date.Now.ToString("yyyy-MM-dd HH:mm:ss") + "] " + _
                     Content + Environment.NewLine
                 ' Try to create and write into the file so generic Access permission issues
                 ' do not interfere with program operation  
@@ -109,8 +109,8 @@ Public Class Logger
         End Try
         ' Delete the .tmp file first - end
 
-        Dim SW As New StreamWriter(retFilename)
-        Dim SR As New StreamReader(Filespec)
+        Using SW As New StreamWriter(retFilename)
+        Using SR As New StreamReader(Filespec)
 
         '-----------------------------------------------------------------------
         ' Write the content at the beginning of the new tmp file
@@ -129,6 +129,8 @@ Public Class Logger
         ' Both files are closed first so the buffered temp content is flushed and neither open
         ' handle blocks File.Copy.
         SR.Close()
+        End Using
+        End Using
         '-----------------------------------------------------------------------
         ' Overwrite the original file with the tmp file
         '-----------------------------------------------------------------------
