@@ -234,10 +234,9 @@ Partial Public Class EditRulesValidator
 
       Try
          If c.CaseSummary.CrashSummary.DateAndTimeOfCrash IsNot Nothing AndAlso c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.HasValue Then tmpInt = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.Value.Month
-         ' LightCondition.Value is read without a HasValue check. Because of AndAlso, it is read
-         ' only when the month matches. If it has no value then, the exception goes to
-         ' ThrowValidatorException and no result is returned here.
-         condition1 = ((tmpInt = 12 Or tmpInt = 1 Or tmpInt = 2) AndAlso
+         ' Because of AndAlso, LightCondition.Value is read only when the month matches and
+         ' LightCondition has a value. Otherwise condition1 stays False and the rule stays silent.
+         condition1 = ((tmpInt = 12 Or tmpInt = 1 Or tmpInt = 2) AndAlso c.CaseSummary.CrashSummary.LightCondition.HasValue AndAlso
                         c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.Daylight)
          If condition1 Then
             ' DateAndTimeOfCrash cannot be Nothing here, because condition1 needed a month read
@@ -247,7 +246,7 @@ Partial Public Class EditRulesValidator
             ' when CrashTime holds a time of day on that same date. Both comparisons are strict:
             ' exactly 6:30:00 PM or 6:15:00 AM passes. For example, daylight at 6:31 PM in January
             ' is flagged.
-            condition2 = ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #6:30:00 PM#) Or
+            condition2 = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime.HasValue AndAlso ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #6:30:00 PM#) Or
                            (c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #6:15:00 AM#))
             If condition2 Then
                If r.RuleType = ValidationRule.RuleTypes.Acceptance Then
@@ -279,11 +278,11 @@ Partial Public Class EditRulesValidator
 
       Try
          If c.CaseSummary.CrashSummary.DateAndTimeOfCrash IsNot Nothing AndAlso c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.HasValue Then tmpInt = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.Value.Month
-         condition1 = ((tmpInt = 3 Or tmpInt = 11) AndAlso
+         condition1 = ((tmpInt = 3 Or tmpInt = 11) AndAlso c.CaseSummary.CrashSummary.LightCondition.HasValue AndAlso
                         c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.Daylight)
          If condition1 Then
             condition2 = False
-            condition2 = ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #8:00:00 PM#) Or
+            condition2 = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime.HasValue AndAlso ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #8:00:00 PM#) Or
                            (c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #5:30:00 AM#))
             If condition2 Then
                If r.RuleType = ValidationRule.RuleTypes.Acceptance Then
@@ -315,11 +314,11 @@ Partial Public Class EditRulesValidator
 
       Try
          If c.CaseSummary.CrashSummary.DateAndTimeOfCrash IsNot Nothing AndAlso c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.HasValue Then tmpInt = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.Value.Month
-         condition1 = ((tmpInt = 4 Or tmpInt = 5 Or tmpInt = 6 Or tmpInt = 7 Or tmpInt = 8 Or tmpInt = 9 Or tmpInt = 10) AndAlso
+         condition1 = ((tmpInt = 4 Or tmpInt = 5 Or tmpInt = 6 Or tmpInt = 7 Or tmpInt = 8 Or tmpInt = 9 Or tmpInt = 10) AndAlso c.CaseSummary.CrashSummary.LightCondition.HasValue AndAlso
                         c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.Daylight)
          If condition1 Then
             condition2 = False
-            condition2 = ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #9:15:00 PM#) Or
+            condition2 = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime.HasValue AndAlso ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #9:15:00 PM#) Or
                            (c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #5:00:00 AM#))
             If condition2 Then
                If r.RuleType = ValidationRule.RuleTypes.Acceptance Then
@@ -351,11 +350,11 @@ Partial Public Class EditRulesValidator
 
       Try
          If c.CaseSummary.CrashSummary.DateAndTimeOfCrash IsNot Nothing AndAlso c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.HasValue Then tmpInt = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.Value.Month
-         condition1 = ((tmpInt = 12 Or tmpInt = 1 Or tmpInt = 2) AndAlso
+         condition1 = ((tmpInt = 12 Or tmpInt = 1 Or tmpInt = 2) AndAlso c.CaseSummary.CrashSummary.LightCondition.HasValue AndAlso
                         c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.Dawn)
          If condition1 Then
             condition2 = False
-            condition2 = ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #6:00:00 AM#) Or
+            condition2 = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime.HasValue AndAlso ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #6:00:00 AM#) Or
                            (c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #8:00:00 AM#))
             If condition2 Then
                If r.RuleType = ValidationRule.RuleTypes.Acceptance Then
@@ -387,11 +386,11 @@ Partial Public Class EditRulesValidator
 
       Try
          If c.CaseSummary.CrashSummary.DateAndTimeOfCrash IsNot Nothing AndAlso c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.HasValue Then tmpInt = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.Value.Month
-         condition1 = ((tmpInt = 3 Or tmpInt = 11) AndAlso
+         condition1 = ((tmpInt = 3 Or tmpInt = 11) AndAlso c.CaseSummary.CrashSummary.LightCondition.HasValue AndAlso
                         c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.Dawn)
          If condition1 Then
             condition2 = False
-            condition2 = ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #5:45:00 AM#) Or
+            condition2 = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime.HasValue AndAlso ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #5:45:00 AM#) Or
                            (c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #8:00:00 AM#))
             If condition2 Then
                If r.RuleType = ValidationRule.RuleTypes.Acceptance Then
@@ -423,11 +422,11 @@ Partial Public Class EditRulesValidator
 
       Try
          If c.CaseSummary.CrashSummary.DateAndTimeOfCrash IsNot Nothing AndAlso c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.HasValue Then tmpInt = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.Value.Month
-         condition1 = ((tmpInt = 4 Or tmpInt = 5 Or tmpInt = 6 Or tmpInt = 7 Or tmpInt = 8 Or tmpInt = 9 Or tmpInt = 10) AndAlso
+         condition1 = ((tmpInt = 4 Or tmpInt = 5 Or tmpInt = 6 Or tmpInt = 7 Or tmpInt = 8 Or tmpInt = 9 Or tmpInt = 10) AndAlso c.CaseSummary.CrashSummary.LightCondition.HasValue AndAlso
                         c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.Dawn)
          If condition1 Then
             condition2 = False
-            condition2 = ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #4:45:00 AM#) Or
+            condition2 = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime.HasValue AndAlso ((c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #4:45:00 AM#) Or
                            (c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #8:00:00 AM#))
             If condition2 Then
                If r.RuleType = ValidationRule.RuleTypes.Acceptance Then
