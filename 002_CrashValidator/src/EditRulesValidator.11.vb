@@ -26,14 +26,14 @@ Partial Public Class EditRulesValidator
             End If
             ' validationError here only means the rule applies, because month and light condition
             ' match. The actual finding is validationWarning.
-            validationError = (lMonth = 12 Or lMonth = 1 Or lMonth = 2) AndAlso (c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.Dusk)
+            validationError = (lMonth = 12 Or lMonth = 1 Or lMonth = 2) AndAlso c.CaseSummary.CrashSummary.LightCondition.HasValue AndAlso (c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.Dusk)
             If validationError Then
                 '-- reset validation warning flag
                 validationWarning = False
                 ' The time-only literals carry the date 1 January 0001, so this compares correctly
                 ' only if CrashTime holds a time of day on that date. The bounds are strict, so
                 ' exactly 15:45 or 18:15 is accepted.
-                validationWarning = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #3:45:00 PM# OrElse c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #6:15:00 PM#
+                validationWarning = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime.HasValue AndAlso (c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #3:45:00 PM# OrElse c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #6:15:00 PM#)
 
                 If validationWarning Then
 
@@ -83,13 +83,13 @@ Partial Public Class EditRulesValidator
             If Not c.CaseSummary.CrashSummary.DateAndTimeOfCrash Is Nothing AndAlso c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.HasValue Then
                 lMonth = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.Value.Month
             End If
-            validationError = (lMonth = 3 Or lMonth = 11) AndAlso (c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.Dusk)
+            validationError = (lMonth = 3 Or lMonth = 11) AndAlso c.CaseSummary.CrashSummary.LightCondition.HasValue AndAlso (c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.Dusk)
             If validationError Then
                 '-- reset validation warning flag
                 validationWarning = False
                 ' The bounds are strict, so 16:15 and 19:45 themselves pass. Together with rules
                 ' 060 and 062, each month falls under exactly one dusk window.
-                validationWarning = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #4:15:00 PM# OrElse c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #7:45:00 PM#
+                validationWarning = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime.HasValue AndAlso (c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #4:15:00 PM# OrElse c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #7:45:00 PM#)
 
                 If validationWarning Then
 
@@ -135,12 +135,12 @@ Partial Public Class EditRulesValidator
             If Not c.CaseSummary.CrashSummary.DateAndTimeOfCrash Is Nothing AndAlso c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.HasValue Then
                 lMonth = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.Value.Month
             End If
-            validationError = (lMonth = 4 Or lMonth = 5 Or lMonth = 6 Or lMonth = 7 Or lMonth = 8 Or lMonth = 9 Or lMonth = 10) AndAlso (c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.Dusk)
+            validationError = (lMonth = 4 Or lMonth = 5 Or lMonth = 6 Or lMonth = 7 Or lMonth = 8 Or lMonth = 9 Or lMonth = 10) AndAlso c.CaseSummary.CrashSummary.LightCondition.HasValue AndAlso (c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.Dusk)
             If validationError Then
                 '-- reset validation warning flag
                 validationWarning = False
                 ' A dusk crash in July at 21:00 passes, while one at 21:01 is flagged.
-                validationWarning = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #5:15:00 PM# OrElse c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #9:00:00 PM#
+                validationWarning = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime.HasValue AndAlso (c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #5:15:00 PM# OrElse c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #9:00:00 PM#)
 
                 If validationWarning Then
 
@@ -243,12 +243,12 @@ Partial Public Class EditRulesValidator
                 lMonth = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.Value.Month
             End If
             ' The range 4 to 10 is the same month set that rule 062 uses for dusk.
-            validationError = (lMonth >= 4 And lMonth <= 10) AndAlso (c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.DarkButLighted Or c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.DarkAndNotLighted Or c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.DarkWithUnknownLighting)
+            validationError = (lMonth >= 4 And lMonth <= 10) AndAlso c.CaseSummary.CrashSummary.LightCondition.HasValue AndAlso (c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.DarkButLighted Or c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.DarkAndNotLighted Or c.CaseSummary.CrashSummary.LightCondition.Value = typeCaseSummaryCrashSummaryLightCondition.DarkWithUnknownLighting)
             If validationError Then
                 '-- reset validation warning flag
                 validationWarning = False
                 ' The bounds are strict, so a dark crash at exactly 07:00 or 16:00 passes.
-                validationWarning = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #7:00:00 AM# AndAlso c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #4:00:00 PM#
+                validationWarning = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime.HasValue AndAlso c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime > #7:00:00 AM# AndAlso c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashTime < #4:00:00 PM#
 
                 If validationWarning Then
 
@@ -275,7 +275,7 @@ Partial Public Class EditRulesValidator
     End Function
 
     ''' <summary>
-    ''' Flags each driver under 3 by year count whose vehicle has body type 12 to 16, checking
+    ''' Flags each driver aged under 3 whose vehicle has body type 12 to 16, checking
     ''' MotorVehicle and then CommercialVehicle. One entry is added per matching driver, so a
     ''' vehicle with two such drivers counts twice.
     ''' </summary>
@@ -318,13 +318,9 @@ Partial Public Class EditRulesValidator
                                         If Not m.MotoristPersonalInformation.DateOfBirth Is Nothing AndAlso m.MotoristPersonalInformation.DateOfBirth.BirthDate.HasValue Then
                                             If IsDate(m.MotoristPersonalInformation.DateOfBirth.BirthDate.ToString) Then
                                                 dateOfBirth = m.MotoristPersonalInformation.DateOfBirth.BirthDate
-                                                ' DateDiff with "yyyy" counts year boundaries
-                                                ' crossed, not full years, and measures to Now
-                                                ' rather than to the crash date. Someone born on the
-                                                ' last day of a year counts as 1 the next day. The
-                                                ' age can be overstated by up to one year, and the
-                                                ' result changes with the day validation runs.
-                                                blnTooYoung = (DateDiff("yyyy", dateOfBirth, Now) < 3)
+                                                ' The age is counted in full years up to the crash
+                                                ' date, or up to today when the crash date is missing.
+                                                blnTooYoung = (AgeAtCrash(c, dateOfBirth) < 3)
                                             End If
 
                                             If blnTooYoung Then
@@ -373,7 +369,7 @@ Partial Public Class EditRulesValidator
                                         If Not m.MotoristPersonalInformation.DateOfBirth Is Nothing AndAlso m.MotoristPersonalInformation.DateOfBirth.BirthDate.HasValue Then
                                             If IsDate(m.MotoristPersonalInformation.DateOfBirth.BirthDate.ToString) Then
                                                 dateOfBirth = m.MotoristPersonalInformation.DateOfBirth.BirthDate
-                                                blnTooYoung = (DateDiff("yyyy", dateOfBirth, Now) < 3)
+                                                blnTooYoung = (AgeAtCrash(c, dateOfBirth) < 3)
                                             End If
 
                                             If blnTooYoung Then
@@ -407,7 +403,7 @@ Partial Public Class EditRulesValidator
     End Function
 
     ''' <summary>
-    ''' Flags drivers under 16 by year count for the listed body types, using the same matching and
+    ''' Flags drivers aged under 16 for the listed body types, using the same matching and
     ''' messages as rule 065.
     ''' </summary>
     Private Function ApplyValidationRule066(ByRef c As CrashesCrash, ByRef r As ValidationRule) As EditRuleValidationResults
@@ -444,11 +440,9 @@ Partial Public Class EditRulesValidator
                                         If Not m.MotoristPersonalInformation.DateOfBirth Is Nothing AndAlso m.MotoristPersonalInformation.DateOfBirth.BirthDate.HasValue Then
                                             If IsDate(m.MotoristPersonalInformation.DateOfBirth.BirthDate.ToString) Then
                                                 dateOfBirth = m.MotoristPersonalInformation.DateOfBirth.BirthDate
-                                                ' Only the years matter here. A birth year 15 below
-                                                ' the current year gives 15 and is flagged. A birth
-                                                ' year 16 below gives 16 and passes, even before the
-                                                ' birthday.
-                                                blnTooYoung = (DateDiff("yyyy", dateOfBirth, Now) < 16)
+                                                ' Full years up to the crash date are counted, so a
+                                                ' driver is flagged until the 16th birthday.
+                                                blnTooYoung = (AgeAtCrash(c, dateOfBirth) < 16)
                                             End If
 
                                             If blnTooYoung Then
@@ -495,7 +489,7 @@ Partial Public Class EditRulesValidator
                                         If Not m.MotoristPersonalInformation.DateOfBirth Is Nothing AndAlso m.MotoristPersonalInformation.DateOfBirth.BirthDate.HasValue Then
                                             If IsDate(m.MotoristPersonalInformation.DateOfBirth.BirthDate.ToString) Then
                                                 dateOfBirth = m.MotoristPersonalInformation.DateOfBirth.BirthDate
-                                                blnTooYoung = (DateDiff("yyyy", dateOfBirth, Now) < 16)
+                                                blnTooYoung = (AgeAtCrash(c, dateOfBirth) < 16)
                                             End If
 
                                             If blnTooYoung Then
@@ -526,6 +520,17 @@ Partial Public Class EditRulesValidator
 
         Return results
 
+    End Function
+
+    ''' <summary>
+    ''' Full years from the birth date to the crash date, or to today when the crash date is missing.
+    ''' </summary>
+    Private Function AgeAtCrash(ByVal c As CrashesCrash, ByVal dateOfBirth As Date) As Integer
+        Dim refDate As Date = Now.Date
+        If c.CaseSummary IsNot Nothing AndAlso c.CaseSummary.CrashSummary IsNot Nothing AndAlso c.CaseSummary.CrashSummary.DateAndTimeOfCrash IsNot Nothing AndAlso c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.HasValue Then refDate = c.CaseSummary.CrashSummary.DateAndTimeOfCrash.CrashDate.Value.Date
+        Dim age As Integer = refDate.Year - dateOfBirth.Year
+        If refDate < dateOfBirth.Date.AddYears(age) Then age -= 1
+        Return age
     End Function
 
 End Class
