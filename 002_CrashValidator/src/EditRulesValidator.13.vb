@@ -388,7 +388,8 @@ Partial Public Class EditRulesValidator
                 For Each v As typeVehicle In c.Bicycle
                     If v IsNot Nothing Then
                         bApplyRule = True
-                        If v.MostHarmfulEventForThisVehicle.Event IsNot Nothing Then
+                        If v.MostHarmfulEventForThisVehicle IsNot Nothing AndAlso
+                           v.MostHarmfulEventForThisVehicle.Event IsNot Nothing Then
                             Dim evt As Integer = CInt(v.MostHarmfulEventForThisVehicle.Event)
                             For Each seqEvent As Nullable(Of typeVehicleEvent) In v.SequenceOfEvents
                                 If seqEvent IsNot Nothing AndAlso seqEvent.HasValue AndAlso CInt(seqEvent.Value) = evt Then
