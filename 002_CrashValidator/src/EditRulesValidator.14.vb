@@ -446,7 +446,11 @@ Partial Public Class EditRulesValidator
                         Next
 
                         If Not b Then
-                            unit = "VehicleID " & m.VehicleInformation.VehicleUnitTypeAndNumber.UnitNumber
+                            If m.VehicleInformation.VehicleUnitTypeAndNumber Is Nothing Then
+                                unit = "VehicleID "
+                            Else
+                                unit = "VehicleID " & m.VehicleInformation.VehicleUnitTypeAndNumber.UnitNumber
+                            End If
                             If r.RuleType = ValidationRule.RuleTypes.Acceptance Then
                                 myResults.ErrorText &= vbNewLine _
                                     & "* Error (Rule " & r.SourceRuleID & " | " & unit & "): " _
@@ -477,7 +481,11 @@ Partial Public Class EditRulesValidator
                         Next
 
                         If Not b Then
-                            unit = "VehicleID " & m.VehicleInformation.VehicleUnitTypeAndNumber.UnitNumber
+                            If m.VehicleInformation.VehicleUnitTypeAndNumber Is Nothing Then
+                                unit = "VehicleID "
+                            Else
+                                unit = "VehicleID " & m.VehicleInformation.VehicleUnitTypeAndNumber.UnitNumber
+                            End If
                             If r.RuleType = ValidationRule.RuleTypes.Acceptance Then
                                 myResults.ErrorText &= vbNewLine _
                                     & "* Error (Rule " & r.SourceRuleID & " | " & unit & "): " _
@@ -510,7 +518,11 @@ Partial Public Class EditRulesValidator
                         Next
 
                         If Not b Then
-                            unit = "VehicleID " & m.VehicleUnitTypeAndNumber.UnitNumber
+                            If m.VehicleUnitTypeAndNumber Is Nothing Then
+                                unit = "VehicleID "
+                            Else
+                                unit = "VehicleID " & m.VehicleUnitTypeAndNumber.UnitNumber
+                            End If
                             If r.RuleType = ValidationRule.RuleTypes.Acceptance Then
                                 myResults.ErrorText &= vbNewLine _
                                     & "* Error (Rule " & r.SourceRuleID & " | " & unit & "): " _
