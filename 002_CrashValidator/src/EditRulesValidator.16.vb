@@ -266,7 +266,7 @@ Partial Class EditRulesValidator
                 For Each v As typeMotorVehicle In c.MotorVehicle
                     If (v IsNot Nothing AndAlso v.VehicleBodyType Is Nothing) Then
 
-                        Dim vehicleText As String = "VehicleID " & v.VehicleInformation.VehicleUnitTypeAndNumber.UnitNumber.ToString
+                        Dim vehicleText As String = "VehicleID " & If(v.VehicleInformation Is Nothing, String.Empty, v.VehicleInformation.VehicleUnitTypeAndNumber.UnitNumber.ToString)
                         If (r.RuleType = ValidationRule.RuleTypes.Acceptance) Then
                             result.ErrorText = result.ErrorText & vbCrLf & "* Error (Rule " & r.SourceRuleID & " | " & vehicleText & "): " & r.RuleSummary
                             result.CountOfErrors = result.CountOfErrors + 1
@@ -287,7 +287,7 @@ Partial Class EditRulesValidator
                 For Each v As typeMotorVehicle In c.CommercialVehicle
                     If (v IsNot Nothing AndAlso v.VehicleBodyType Is Nothing) Then
 
-                        Dim vehicleText As String = "VehicleID " & v.VehicleInformation.VehicleUnitTypeAndNumber.UnitNumber.ToString
+                        Dim vehicleText As String = "VehicleID " & If(v.VehicleInformation Is Nothing, String.Empty, v.VehicleInformation.VehicleUnitTypeAndNumber.UnitNumber.ToString)
                         If (r.RuleType = ValidationRule.RuleTypes.Acceptance) Then
                             result.ErrorText = result.ErrorText & vbCrLf & "* Error (Rule " & r.SourceRuleID & " | " & vehicleText & "): " & r.RuleSummary
                             result.CountOfErrors = result.CountOfErrors + 1
