@@ -426,7 +426,7 @@ Partial Public Class EditRulesValidator
 
     ''' <summary>
     ''' Rule 124 checks drivers only, so nonmotorists never draw this flag. It adds one flag per
-    ''' driver with no speeding-related value.
+    ''' driver with personal information and no speeding-related value.
     ''' </summary>
     Private Function ApplyValidationRule124(ByRef c As CrashesCrash, ByRef r As ValidationRule) As EditRuleValidationResults
         Dim Res As New EditRuleValidationResults With {.ErrorText = String.Empty, .WarningText = String.Empty}
@@ -436,7 +436,7 @@ Partial Public Class EditRulesValidator
                     If Not d Is Nothing Then
                         ' SpeedingRelated is a single nullable value. Any value, zero included,
                         ' passes.
-                        If Not d.SpeedingRelated.HasValue Then
+                        If Not d.SpeedingRelated.HasValue AndAlso Not d.MotoristPersonalInformation Is Nothing Then
                             Dim s As String = "Person ID " & d.MotoristPersonalInformation.PersonID
                             'Make sure to change IIf condition below when new edit rules are placed in production
                             If r.RuleType = ValidationRule.RuleTypes.Acceptance Then
@@ -532,7 +532,7 @@ Partial Public Class EditRulesValidator
             If Not c.Nonmotorist Is Nothing Then
                 For Each d As typeNonmotorist In c.Nonmotorist
                     If Not d Is Nothing Then
-                        If Not d.NonMotoristActionOrCircumstancePriorToCrash.ActionOrCircumstance.HasValue Then
+                        If d.NonMotoristActionOrCircumstancePriorToCrash Is Nothing OrElse Not d.NonMotoristActionOrCircumstancePriorToCrash.ActionOrCircumstance.HasValue Then
                             Dim s As String = "Person ID " & d.NonmotoristPersonalInformation.PersonID
                             'Make sure to change IIf condition below when new edit rules are placed in production
                             If r.RuleType = ValidationRule.RuleTypes.Acceptance Then
@@ -565,7 +565,7 @@ Partial Public Class EditRulesValidator
                     If Not d Is Nothing Then
                         ' This reads the same prior-to-crash block as rule 127 but judges a
                         ' different field. A person can pass one rule and be flagged by the other.
-                        If Not d.NonMotoristActionOrCircumstancePriorToCrash.ToOrFromSchool.HasValue Then
+                        If d.NonMotoristActionOrCircumstancePriorToCrash Is Nothing OrElse Not d.NonMotoristActionOrCircumstancePriorToCrash.ToOrFromSchool.HasValue Then
                             Dim s As String = "Person ID " & d.NonmotoristPersonalInformation.PersonID
                             'Make sure to change IIf condition below when new edit rules are placed in production
                             If r.RuleType = ValidationRule.RuleTypes.Acceptance Then
