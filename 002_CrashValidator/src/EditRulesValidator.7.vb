@@ -299,9 +299,9 @@ Partial Public Class EditRulesValidator
                             ' element counts as present.
                             If Not nm.NonMotoristActionsOrCircumstancesAtTimeofCrash Is Nothing AndAlso nm.NonMotoristActionsOrCircumstancesAtTimeofCrash.Max().HasValue Then ministerialNMActionAtTime = CType(nm.NonMotoristActionsOrCircumstancesAtTimeofCrash.Max().Value, Integer)
 
-                            ' Location has no HasValue test, so it counts as missing only when its
-                            ' integer value is -1.
-                            Dim ministerialNMLocationAtTime As Integer = CType(nm.NonMotoristLocationAtTimeOfCrash, Integer)
+                            ' Location counts as missing when it is unset (0), leaving -1.
+                            Dim ministerialNMLocationAtTime As Integer = -1
+                            If nm.NonMotoristLocationAtTimeOfCrash <> Nothing Then ministerialNMLocationAtTime = CType(nm.NonMotoristLocationAtTimeOfCrash, Integer)
 
                             'Any nulls error
                             Dim isMinisterialNMMissing As Boolean = False
@@ -310,6 +310,7 @@ Partial Public Class EditRulesValidator
                             isMinisterialNMMissing = ministerialNMActionPriorCrash = -1 Or ministerialNMActionAtTime = -1 Or ministerialNMLocationAtTime = -1
 
                             If isMinisterialNMMissing Then
+                                e = "PersonID " & nmPersonId.ToString
                                 'error
                                 'Error (3701): In ReportID [x], PersonType = (3,4,5,6 or 8), Error(3701): Required data are missing or incomplete.  PersonType of ( ) requires basic information.
                                 If r.RuleType = ValidationRule.RuleTypes.Acceptance Then
