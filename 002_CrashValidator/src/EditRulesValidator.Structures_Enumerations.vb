@@ -195,7 +195,7 @@ Partial Public Class EditRulesValidator
                             Not vehicle.MotorCarrierIdentification.CarrierAddress.StateCode.HasValue OrElse
                             String.IsNullOrEmpty(CStr(vehicle.MotorCarrierIdentification.CarrierAddress.StateCode.Value)) OrElse
                             String.IsNullOrEmpty(vehicle.MotorCarrierIdentification.CarrierAddress.PostalCode) Then
-                            Dim vehicleId As String = "VehicleID " & vehicle.VehicleInformation.VehicleUnitTypeAndNumber.UnitNumber
+                            Dim vehicleId As String = "VehicleID " & If(vehicle.VehicleInformation IsNot Nothing, vehicle.VehicleInformation.VehicleUnitTypeAndNumber.UnitNumber, String.Empty)
                             If rule.RuleType = ValidationRule.RuleTypes.Acceptance Then
                                 results.ErrorText = results.ErrorText & vbCrLf & "* Error (Rule " & rule.SourceRuleID & " | " & vehicleId & "): " & rule.RuleSummary
                                 results.CountOfErrors += 1
