@@ -71,17 +71,16 @@ Partial Public Class EditRulesValidator
                         "Name: " &
                         x.MotoristPersonalInformation.NameOfPerson
                     Next
-                    ' This count is the raw array length and includes Nothing entries, while the
-                    ' loop below skips them. For example, an array of 3 with one Nothing entry
-                    ' shows "Nonmotorist Count: 3" but writes only two person lines.
+                    ' This count covers only the entries the loop below writes, so it matches
+                    ' the number of nonmotorist lines.
                     .CaseSummaryText = .CaseSummaryText & ControlChars.NewLine &
                     "  Nonmotorist Count: " &
-                    If(c.Nonmotorist Is Nothing, 0, c.Nonmotorist.Length).ToString()
+                    If(c.Nonmotorist Is Nothing, 0, c.Nonmotorist.Count(Function(n) n IsNot Nothing AndAlso n.NonmotoristPersonalInformation IsNot Nothing)).ToString()
                     ' The Nonmotorist array itself may be Nothing. That case reports a count of 0
                     ' and writes no lines.
                     If Not c.Nonmotorist Is Nothing Then
                         For Each y As typeNonmotorist In c.Nonmotorist
-                            If Not y Is Nothing Then
+                            If Not y Is Nothing AndAlso Not y.NonmotoristPersonalInformation Is Nothing Then
                                 .CaseSummaryText = .CaseSummaryText & ControlChars.NewLine &
                                 "    " & "PersonID: " &
                                 y.NonmotoristPersonalInformation.PersonID & "|" &
