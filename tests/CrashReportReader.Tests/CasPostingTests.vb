@@ -73,6 +73,49 @@ Public Class CasPostingTests
   End Sub
 
   <Fact>
+  Public Sub StateDotDamageOfACrashWithoutDateDoesNotEndTheFile()
+    Dim folder As String = Path.Combine(Path.GetTempPath(), "CasPostingTests")
+    Directory.CreateDirectory(folder)
+    Dim fileSpec As String = Path.Combine(folder, "NoDate.xml")
+    Try
+      Dim damage As String = "</RoadwayOnWhichVehicleWasTraveling>" & vbLf & "<PropertyDamage><NameOfPropertyOwner>State DOT</NameOfPropertyOwner><DescriptionOfDamage>Guide rail</DescriptionOfDamage></PropertyDamage>"
+      Dim xml As String = File.ReadAllText(SamplePath)
+      Dim at As Integer = xml.IndexOf("</RoadwayOnWhichVehicleWasTraveling>")
+      File.WriteAllText(fileSpec, xml.Substring(0, at).Replace("<CrashDate>2026-06-12</CrashDate>", "<CrashDate xsi:nil=""true"" />") & damage & xml.Substring(at + "</RoadwayOnWhichVehicleWasTraveling>".Length))
+      Dim document As SubmissionDocument = Nothing
+      Dim results As String = Nothing
+      Using reader As New ImportBO
+        reader.DateTimeOfLastProcess = DateTime.Now
+        reader.ProcessOneFile(fileSpec, document, results, Nothing, "SPD01", Path.Combine(folder, "NoDate.log"))
+      End Using
+      ' The State DOT damage notice is built after the crash is posted; it must not end the file.
+      Assert.DoesNotContain("Exception thrown", results)
+      Assert.Equal(2, results.Split({"DOT Case Number: "}, StringSplitOptions.None).Length - 1)
+    Finally
+      Directory.Delete(folder, True)
+    End Try
+  End Sub
+
+  <Theory>
+  <InlineData(3, "PostPedestrian")>
+  <InlineData(5, "PostOtherPersons")>
+  Public Sub NonmotoristAndWitnessWithoutBirthDateArePostedToCas1(ByVal personType As Integer, ByVal procedure As String)
+    Dim crash As CrashesCrash = SampleCrash()
+    With crash.Nonmotorist(0).NonmotoristPersonalInformation
+      .PersonType = CType(personType, typePersonPersonType)
+      .DateOfBirth = Nothing
+      .InjuryStatus = Nothing
+    End With
+    crash.Witness(0).WitnessPersonalInformation.DateOfBirth = Nothing
+    Dim accidentNumber As Integer = CAS1Controller.PostCase(0, crash)
+    Dim cas1 As String = CurrentConfiguration.CAS1ConnectionString
+    Dim nonmotorist As DataRow = Rows(cas1, procedure, "DOTCaseNumber", accidentNumber).Single(Function(row) CInt(row("PersonID")) = 3)
+    Assert.True(IsDBNull(nonmotorist("DOB")))
+    Assert.True(IsDBNull(nonmotorist("InjuryClassification")))
+    Assert.True(IsDBNull(Rows(cas1, "PostOtherPersons", "DOTCaseNumber", accidentNumber).Single(Function(row) CInt(row("PersonID")) = 4)("DOB")))
+  End Sub
+
+  <Fact>
   Public Sub LookupsReadSeededAgenciesAndNewestSchema()
     Assert.Equal("http://www.ct.gov/dot/schemas/CTCrash.xsd", CAS2Controller.SchemaNamespace)
     Dim contacts As DataSet = Nothing

@@ -71,6 +71,30 @@ Public Class EditRulesTests
     Assert.Equal(warnings > 0, results.WarningText.Contains("* Warning (Rule W11): "))
   End Sub
 
+  <Theory>
+  <InlineData("", "<CrashTime>14:35:00</CrashTime>")>
+  <InlineData("<LightCondition>1</LightCondition>", "")>
+  <InlineData("<LightCondition>3</LightCondition>", "")>
+  Public Sub MissingLightConditionOrCrashTimeLeavesTheTimeOfDayRulesSilent(ByVal lightCondition As String, ByVal crashTime As String)
+    Dim results = Validate(SampleCrash(0, "<LightCondition>1</LightCondition>", lightCondition, "<CrashTime>14:35:00</CrashTime>", crashTime))
+    Assert.Equal(0, results.CountOfErrors)
+    Assert.Equal(0, results.CountOfWarnings)
+  End Sub
+
+  <Fact>
+  Public Sub DriverAgeIsCountedInFullYearsUpToTheCrashDate()
+    'Crash 1 is on 2026-06-12; a driver born 2010-09-01 is then 15, whatever day validation runs
+    Dim results = Validate(SampleCrash(0, "<BirthDate>1985-03-22<", "<BirthDate>2010-09-01<"))
+    Assert.Equal(1, results.CountOfWarnings)
+    Assert.StartsWith(vbCrLf & "* Warning (Rule W18 | VehicleID 1): ", results.WarningText)
+  End Sub
+
+  <Fact>
+  Public Sub NonmotoristWithoutLocationIsNamedByRule029()
+    Dim results = Validate(SampleCrash(0, "<NonMotoristLocationAtTimeOfCrash>1</NonMotoristLocationAtTimeOfCrash>", ""))
+    Assert.Contains("* Error (Rule A29 | PersonID 3): ", results.ErrorText)
+  End Sub
+
   <Fact>
   Public Sub WarningRuleBreachAddsWarningOnly()
     Dim results = Validate(SampleCrash(0, "<Narrative>V1 turned left from Farmington Avenue onto Main Street and struck the bicyclist crossing in the crosswalk.<", "<Narrative>Bike<"))
