@@ -155,7 +155,7 @@ Partial Public Class EditRulesValidator
                     ' If no restraint value is recorded, this gives -1, which is outside the
                     ' allowed codes. A missing value in a checked seat is therefore reported, not
                     ' skipped.
-                    Dim _vv56 As Integer = If(n.RestraintSystems.RestraintSystem.HasValue, CInt(n.RestraintSystems.RestraintSystem.Value), -1)
+                    Dim _vv56 As Integer = If(n.RestraintSystems.RestraintSystem.HasValue, n.RestraintSystems.RestraintSystem.Value, -1)
                     v_invalid_code = (_vv56 <> 0) And (_vv56 <> 88) And (_vv56 <> 97) And (_vv56 <> 99)
                     If v_invalid_code Then
                         ' The key is only read when the person is reported.
