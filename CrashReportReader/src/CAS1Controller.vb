@@ -887,22 +887,22 @@ Public NotInheritable Class CAS1Controller
             End If
         End If
 
-        ' Only the first contributing circumstance is used. 0 gives 7; 2, 3 and 5 give 6; 4 gives
-        ' 3; 7 and 8 give 2; 9 gives 5. Every other code, including 1, 88 and 99, gives 8. With no
-        ' circumstance the value stays 0.
+        ' Only the first contributing circumstance is used. 0 gives 7; 2, 3 and 13 give 6; 5 gives
+        ' 3; 7 and 8 give 2; 10 gives 5. Every other code, including 1, 4, 9, 88 and 99, gives 8. With
+        ' no circumstance the value stays 0.
         Dim DefectiveEquipmentCode As Integer = 0 'Dictionary is empty in OLD legcay file
         If vehicle.VehicleInformation.ContributingCircumstancesVehicle IsNot Nothing AndAlso vehicle.VehicleInformation.ContributingCircumstancesVehicle.Length > 0 _
         AndAlso vehicle.VehicleInformation.ContributingCircumstancesVehicle(0).HasValue Then
             DefectiveEquipmentCode = vehicle.VehicleInformation.ContributingCircumstancesVehicle(0).Value
             If DefectiveEquipmentCode = 0 Then '0. None = 88 - Not Applicable
                 DefectiveEquipmentCode = 7
-            ElseIf DefectiveEquipmentCode = 2 Or DefectiveEquipmentCode = 3 Or DefectiveEquipmentCode = 5 Then 'Body, doors = 1, Exhaust system = 3, Truck coupling/trailer hitch = 13
+            ElseIf DefectiveEquipmentCode = 2 Or DefectiveEquipmentCode = 3 Or DefectiveEquipmentCode = 13 Then 'Exhaust system = 2, Body, doors = 3, Truck coupling/trailer hitch = 13
                 DefectiveEquipmentCode = 6
-            ElseIf DefectiveEquipmentCode = 4 Then 'Power train - DtrainWheels 2 Steering is Missing 
+            ElseIf DefectiveEquipmentCode = 5 Then 'Power train = 5 - DtrainWheels 2 Steering is Missing 
                 DefectiveEquipmentCode = 3
             ElseIf DefectiveEquipmentCode = 7 Or DefectiveEquipmentCode = 8 Then 'Tires = 7, wheels = 8
                 DefectiveEquipmentCode = 2
-            ElseIf DefectiveEquipmentCode = 9 Then 'Windows/windshield
+            ElseIf DefectiveEquipmentCode = 10 Then 'Windows/windshield = 10
                 DefectiveEquipmentCode = 5
             Else
                 DefectiveEquipmentCode = 8
@@ -1237,13 +1237,13 @@ Public NotInheritable Class CAS1Controller
             DefectiveEquipmentCode = bicycle.ContributingCircumstancesVehicle(0).Value
             If DefectiveEquipmentCode = 0 Then '0. None = 88 - Not Applicable
                 DefectiveEquipmentCode = 7
-            ElseIf DefectiveEquipmentCode = 2 Or DefectiveEquipmentCode = 3 Or DefectiveEquipmentCode = 5 Then 'Body, doors = 1, Exhaust system = 3, Truck coupling/trailer hitch = 13
+            ElseIf DefectiveEquipmentCode = 2 Or DefectiveEquipmentCode = 3 Or DefectiveEquipmentCode = 13 Then 'Exhaust system = 2, Body, doors = 3, Truck coupling/trailer hitch = 13
                 DefectiveEquipmentCode = 6
-            ElseIf DefectiveEquipmentCode = 4 Then 'Power train - DtrainWheels 2 Steering is Missing 
+            ElseIf DefectiveEquipmentCode = 5 Then 'Power train = 5 - DtrainWheels 2 Steering is Missing 
                 DefectiveEquipmentCode = 3
             ElseIf DefectiveEquipmentCode = 7 Or DefectiveEquipmentCode = 8 Then 'Tires = 7, wheels = 8
                 DefectiveEquipmentCode = 2
-            ElseIf DefectiveEquipmentCode = 9 Then 'Windows/windshield
+            ElseIf DefectiveEquipmentCode = 10 Then 'Windows/windshield = 10
                 DefectiveEquipmentCode = 5
             Else
                 DefectiveEquipmentCode = 8

@@ -4,7 +4,7 @@ Imports System.Security
 Imports System.Security.Cryptography
 
 ''' <summary>
-''' Encrypt and Decrypt rebuild the same key and IV from these constants on every call. Changing
+''' Encrypt and Decrypt rebuild the same key and IV from these values on every call. Changing
 ''' PassPhrase, SaltValue, InitVector or KeySize therefore makes text encrypted earlier
 ''' undecryptable. The key is 256 \ 8 = 32 bytes from Rfc2898DeriveBytes, which rejects a salt
 ''' shorter than 8 bytes. RijndaelManaged keeps its default 128-bit block, so InitVector must
@@ -20,14 +20,14 @@ Public NotInheritable Class Crypto
     '''-----------------------------------------------------------------------
 
     '''-----------------------------------------------------------------------
-    ''' <value>This is the private passphrase value.</value>
+    ''' <value>This is the private passphrase value, read once from the CryptoPassPhrase setting.</value>
     '''-----------------------------------------------------------------------
-    Public Const PassPhrase As String = "YOUR_PASSPHRASE_HERE"
+    Public Shared ReadOnly PassPhrase As String = System.Configuration.ConfigurationManager.AppSettings("CryptoPassPhrase")
 
     '''-----------------------------------------------------------------------
-    ''' <value>This is the private salt value.</value>
+    ''' <value>This is the private salt value, read once from the CryptoSaltValue setting.</value>
     '''-----------------------------------------------------------------------
-    Public Const SaltValue As String = "YOUR_SALT_HERE"
+    Public Shared ReadOnly SaltValue As String = System.Configuration.ConfigurationManager.AppSettings("CryptoSaltValue")
 
     '''-----------------------------------------------------------------------
     ''' <value>This is the private hash algorithm.</value>

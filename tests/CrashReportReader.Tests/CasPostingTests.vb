@@ -115,6 +115,21 @@ Public Class CasPostingTests
     Assert.True(IsDBNull(Rows(cas1, "PostOtherPersons", "DOTCaseNumber", accidentNumber).Single(Function(row) CInt(row("PersonID")) = 4)("DOB")))
   End Sub
 
+  <Theory>
+  <InlineData(4, 8)>
+  <InlineData(5, 3)>
+  <InlineData(9, 8)>
+  <InlineData(10, 5)>
+  Public Sub DefectCircumstanceGivesItsLegacyEquipmentCode(ByVal circumstance As Integer, ByVal legacyCode As Integer)
+    Dim crash As CrashesCrash = SampleCrash()
+    Dim code As New Nullable(Of typeVehicleContributingCircumstancesVehicle)(CType(circumstance, typeVehicleContributingCircumstancesVehicle))
+    crash.MotorVehicle(0).VehicleInformation.ContributingCircumstancesVehicle = {code}
+    crash.Bicycle(0).ContributingCircumstancesVehicle = {code}
+    Dim accidentNumber As Integer = CAS1Controller.PostCase(0, crash)
+    Dim vehicles As DataRow() = Rows(CurrentConfiguration.CAS1ConnectionString, "PostVehicle", "DOTCaseNumber", accidentNumber)
+    Assert.Equal({CDec(legacyCode), CDec(legacyCode)}, vehicles.Select(Function(vehicle) CDec(vehicle("DefectiveEquipmentCode"))))
+  End Sub
+
   <Fact>
   Public Sub LookupsReadSeededAgenciesAndNewestSchema()
     Assert.Equal("http://www.ct.gov/dot/schemas/CTCrash.xsd", CAS2Controller.SchemaNamespace)
